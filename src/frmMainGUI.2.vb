@@ -234,10 +234,10 @@ Partial Public Class frmMainGUI
             tasknode.ChildNodes(8 + i).InnerText = lstSources.Items(i).ToString
         Next i
 
-        XMLFile.Save(XMLFileName)
-
         ' set the last task to the edited task
         XMLFile.SelectSingleNode("drarevexbackup/settings/last/text()").Value = barTasks.SelectedItem.Text
+
+        XMLFile.Save(XMLFileName)
 
         ' turn the listbar back on
         barTasks.Enabled = True
@@ -363,6 +363,47 @@ Partial Public Class frmMainGUI
     End Sub
 
     '-----------------------------------------------------------------------------------
+    ' Event: chkPassword_CheckedChanged
+    '   When the Password checkbox is changed, update the settings file.  The password
+    '   can only be typed while it is checked.
+    '-----------------------------------------------------------------------------------
+    '-----------------------------------------------------------------------------------
+    Private Sub chkPassword_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkPassword.CheckedChanged
+        XMLFile.SelectSingleNode("drarevexbackup/settings/protected/text()").Value = CStr(chkPassword.Checked)
+        txtPassword.Enabled = chkPassword.Checked
+        XMLFile.Save(XMLFileName)
+    End Sub
+
+    '-----------------------------------------------------------------------------------
+    ' Event: chkPassword_VisibleChanged
+    '   The password textbox shows with the Password checkbox.
+    '-----------------------------------------------------------------------------------
+    '-----------------------------------------------------------------------------------
+    Private Sub chkPassword_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkPassword.VisibleChanged
+        txtPassword.Visible = chkPassword.Visible
+    End Sub
+
+    '-----------------------------------------------------------------------------------
+    ' Event: txtPassword_VisibleChanged
+    '   The password label shows with the password textbox.
+    '-----------------------------------------------------------------------------------
+    '-----------------------------------------------------------------------------------
+    Private Sub txtPassword_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPassword.VisibleChanged
+        lblPassword.Visible = txtPassword.Visible
+    End Sub
+
+    '-----------------------------------------------------------------------------------
+    ' Event: txtPassword_TextChanged
+    '   When the password is changed, update the settings file.
+    '-----------------------------------------------------------------------------------
+    '-----------------------------------------------------------------------------------
+    Private Sub txtPassword_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPassword.TextChanged
+        ' A new file's password element is empty and has no text node, so InnerText is set.
+        XMLFile.SelectSingleNode("drarevexbackup/settings/password").InnerText = txtPassword.Text
+        XMLFile.Save(XMLFileName)
+    End Sub
+
+    '-----------------------------------------------------------------------------------
     ' Event: btnRemove_Click
     '   Remove the backup task by the name of the currently selected button
     '-----------------------------------------------------------------------------------
@@ -403,7 +444,7 @@ Partial Public Class frmMainGUI
     '-----------------------------------------------------------------------------------
     Private Sub btnAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         'check for # of backups in trial mode
-        If barTasks.Items.Count = 3 AndAlso SerialShield.SS_IsUnlocked = False Then
+        If barTasks.Items.Count = 3 AndAlso Global.Drarevex.SerialShield.SS_IsUnlocked = False Then
             ' Trial copies with three tasks get the activation dialog instead. The wizard is not
             ' opened, whatever the dialog returns.
             MessageBox.Show("Only three (3) backups are allowed in trial mode.", "Drarevex Backup", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -475,6 +516,37 @@ Partial Public Class frmMainGUI
             btnBackup.Visible = False
         End If
 
+    End Sub
+
+    '-----------------------------------------------------------------------------------
+    ' Event: btnRemove_VisibleChanged
+    '   The remove button shows whether a task is selected; the edit and backup
+    '   buttons follow it.
+    '-----------------------------------------------------------------------------------
+    '-----------------------------------------------------------------------------------
+    Private Sub btnRemove_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemove.VisibleChanged
+        Dim visibility As Boolean = btnRemove.Visible
+
+        btnEdit.Visible = visibility
+        btnBackup.Visible = visibility
+    End Sub
+
+    '-----------------------------------------------------------------------------------
+    ' Event: btnBackup_Click
+    '   Back up the selected task now, the way the watcher starts a scheduled one.  If
+    '   a backup is already running, the task is queued and runs after it.
+    '-----------------------------------------------------------------------------------
+    '-----------------------------------------------------------------------------------
+    Private Sub btnBackup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBackup.Click
+        If Working = False Then
+            Working = True
+            CurrentTask = barTasks.SelectedItem.Text
+            progFile.Value = 0
+            progTotal.Value = 0
+            threadBackup.RunWorkerAsync()
+        Else
+            MissedTasks.Add(barTasks.SelectedItem.Text)
+        End If
     End Sub
 #End Region
 

@@ -88,12 +88,9 @@ Partial Public Class frmMainGUI
 
         Dim dtmCurrent As DateTime = Now
 
-        ' Example: at 2:37 PM with Interval 3 this gives 5:00 PM. When the minute is already 0
-        ' nothing is added, so the current hour itself is returned.
-        If dtmCurrent.Minute > 0 Then
-            dtmCurrent = dtmCurrent.AddHours(Interval)
-            dtmCurrent = dtmCurrent.AddMinutes(-dtmCurrent.Minute)
-        End If
+        ' Example: at 2:37 PM with Interval 3 this gives 5:00 PM, and at 2:00 PM it gives 5:00 PM.
+        dtmCurrent = dtmCurrent.AddHours(Interval)
+        dtmCurrent = dtmCurrent.AddMinutes(-dtmCurrent.Minute)
 
         Return dtmCurrent.ToString("h:mm tt")
     End Function
@@ -283,15 +280,16 @@ Partial Public Class frmMainGUI
                     ' every file is taken.
                     If chkIncremental.Enabled = True Then
                         If Incremental = True Then
-                            ' The drive letter becomes a folder and the path after "X:" is
-                            ' appended. Example: "D:\Docs\a.txt" with "E:\Backup" maps to
-                            ' "E:\Backup\Drive_D\Docs\a.txt". Source paths are expected to start
-                            ' with a drive letter and colon.
+                            ' The drive letter becomes a folder and the whole path below the
+                            ' root is appended. Example: "D:\Docs\a.txt" with "E:\Backup" maps to
+                            ' "E:\Backup\Drive_D\Docs\a.txt"; where the root is "/", "/src/a.txt"
+                            ' maps to "E:\Backup\Drive_/src/a.txt".
                             drive = Path.GetPathRoot(copyFile).Substring(0, 1)
                             ' A file is taken when its copy is missing or the source was written
-                            ' later than the copy. This relies on the copy's write time being set
-                            ' to the source's after each copy.
-                            If File.Exists(Destination & "\Drive_" & drive & copyFile.Substring(2)) = False OrElse File.GetLastWriteTime(copyFile) > File.GetLastWriteTime(Destination & "\Drive_" & drive & copyFile.Substring(2)) Then
+                            ' more than a second later than the copy. This relies on the copy's
+                            ' write time being set to the source's after each copy, which a file
+                            ' system may round.
+                            If File.Exists(Destination & "\Drive_" & drive & copyFile.Substring(Path.GetPathRoot(copyFile).TrimEnd("\"c).Length)) = False OrElse File.GetLastWriteTime(copyFile) > File.GetLastWriteTime(Destination & "\Drive_" & drive & copyFile.Substring(Path.GetPathRoot(copyFile).TrimEnd("\"c).Length)).AddSeconds(1) Then
                                 If BackupFiles.Contains(copyFile) = False Then : BackupFiles.Add(copyFile) : End If
                             End If
                         Else
@@ -310,7 +308,7 @@ Partial Public Class frmMainGUI
                 If chkIncremental.Enabled = True Then
                     If Incremental = True Then
                         drive = Path.GetPathRoot(singleFile).Substring(0, 1)
-                        If File.Exists(Destination & "\Drive_" & drive & singleFile.Substring(2)) = False OrElse File.GetLastWriteTime(singleFile) > File.GetLastWriteTime(Destination & "\Drive_" & drive & singleFile.Substring(2)) Then
+                        If File.Exists(Destination & "\Drive_" & drive & singleFile.Substring(Path.GetPathRoot(singleFile).TrimEnd("\"c).Length)) = False OrElse File.GetLastWriteTime(singleFile) > File.GetLastWriteTime(Destination & "\Drive_" & drive & singleFile.Substring(Path.GetPathRoot(singleFile).TrimEnd("\"c).Length)).AddSeconds(1) Then
                             If BackupFiles.Contains(singleFile) = False Then : BackupFiles.Add(singleFile) : End If
                         End If
                     Else
@@ -335,8 +333,8 @@ Partial Public Class frmMainGUI
 
         If Mode = "File copying" Then
 
-            If File.Exists(LogFile) = False Then : CreateLogFile() : End If
-            Dim SWLog As StreamWriter = New StreamWriter(LogFile, True)
+            If chkSaveLog.Checked AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
+            Dim SWLog As StreamWriter = If(chkSaveLog.Checked, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
             SWLog.Write("<h2>" & CurrentTask & "</h2>")
             SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
             SWLog.Write(BackupFiles.Count.ToString & " item(s)")
@@ -367,10 +365,10 @@ Partial Public Class frmMainGUI
                 FilePercent = 0
                 CurrentFile = Path.GetFileName(BackupFiles.Item(I).ToString)
                 Me.threadWatch.ReportProgress(1)
-                BackupFile(BackupFiles.Item(I).ToString, Destination & "\Drive_" & drive & BackupFiles.Item(I).ToString.Substring(2))
+                BackupFile(BackupFiles.Item(I).ToString, Destination & "\Drive_" & drive & BackupFiles.Item(I).ToString.Substring(Path.GetPathRoot(BackupFiles.Item(I).ToString).TrimEnd("\"c).Length))
                 ' Copies the source's write time onto the backup, so the incremental comparison
                 ' sees them as equal on the next run.
-                File.SetLastWriteTime(Destination & "\Drive_" & drive & BackupFiles.Item(I).ToString.Substring(2), File.GetLastWriteTime(BackupFiles.Item(I).ToString))
+                File.SetLastWriteTime(Destination & "\Drive_" & drive & BackupFiles.Item(I).ToString.Substring(Path.GetPathRoot(BackupFiles.Item(I).ToString).TrimEnd("\"c).Length), File.GetLastWriteTime(BackupFiles.Item(I).ToString))
                 ' Integer percent of files done. Example: 3 of 8 files gives 37.
                 TotalProgress = (I + 1) * 100 \ BackupFiles.Count
                 SWLog.Write(BackupFiles.Item(I).ToString & "<br>")
@@ -400,8 +398,8 @@ Partial Public Class frmMainGUI
                 ZOutStream.Password = txtPassword.Text
             End If
 
-            If File.Exists(LogFile) = False Then : CreateLogFile() : End If
-            Dim SWLog As StreamWriter = New StreamWriter(LogFile, True)
+            If chkSaveLog.Checked AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
+            Dim SWLog As StreamWriter = If(chkSaveLog.Checked, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
             SWLog.Write("<h2>" & CurrentTask & "</h2>")
             SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
             SWLog.Write(BackupFiles.Count.ToString & " item(s)")
@@ -493,8 +491,8 @@ Partial Public Class frmMainGUI
             If chkPassword.Checked Then
                 ZOutStream.Password = txtPassword.Text
             End If
-            If File.Exists(LogFile) = False Then : CreateLogFile() : End If
-            Dim SWLog As StreamWriter = New StreamWriter(LogFile, True)
+            If chkSaveLog.Checked AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
+            Dim SWLog As StreamWriter = If(chkSaveLog.Checked, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
             SWLog.Write("<h2>" & CurrentTask & "</h2>")
             SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
             SWLog.Write(BackupFiles.Count.ToString & " item(s)")
@@ -573,8 +571,8 @@ Partial Public Class frmMainGUI
                 ZOutStream.Password = txtPassword.Text
             End If
 
-            If File.Exists(LogFile) = False Then : CreateLogFile() : End If
-            Dim SWLog As StreamWriter = New StreamWriter(LogFile, True)
+            If chkSaveLog.Checked AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
+            Dim SWLog As StreamWriter = If(chkSaveLog.Checked, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
             SWLog.Write("<h2>" & CurrentTask & "</h2>")
             SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
             SWLog.Write(BackupFiles.Count.ToString & " item(s)")
@@ -680,6 +678,20 @@ Partial Public Class frmMainGUI
 
         End Using
 
+    End Sub
+
+    ' Creates a new, empty log file with the head and style that the entries need
+    Private Sub CreateLogFile()
+        If Directory.Exists(Directory.GetParent(LogFile).ToString) = False Then : Directory.CreateDirectory(Directory.GetParent(LogFile).ToString) : End If
+        File.WriteAllText(LogFile, "<html><head><title>Drarevex Backup - Activity log</title>" & _
+            "<style>body {font-family: Tahoma, sans-serif; font-size: 10pt} #small {font-size: 8pt; color: gray}</style></head><body>")
+    End Sub
+
+    ' Asks the running backup to stop after the current file
+    Private Sub picCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picCancel.Click
+        picCancel.Enabled = False
+        CancelBackup = True
+        threadBackup.CancelAsync()
     End Sub
 
     Private Sub threadBackup_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles threadBackup.RunWorkerCompleted

@@ -1,0 +1,173 @@
+Imports System.Reflection
+Imports ICSharpCode.SharpZipLib.Zip
+
+' J7 to J9: Backup Now! in each mode, incremental runs, masks, cancelling and the scheduled run.
+Public Class BackupTests
+
+    ' A source tree: src/a.txt, src/sub/b.doc, src/c.tmp, more/d.txt and the single file e.txt
+    Private Shared Function Sources() As String()
+        Dim src = NewFolder("src"), more = NewFolder("more")
+        Directory.CreateDirectory(Path.Combine(src, "sub"))
+        File.WriteAllText(Path.Combine(src, "a.txt"), "alpha")
+        File.WriteAllText(Path.Combine(src, "sub", "b.doc"), "beta")
+        File.WriteAllText(Path.Combine(src, "c.tmp"), "temp")
+        File.WriteAllText(Path.Combine(more, "d.txt"), "delta")
+        File.WriteAllText(Path.Combine(Home, "e.txt"), "echo")
+        Return {src, more, Path.Combine(Home, "e.txt")}
+    End Function
+
+    ' The copy of a source file in the store: store/Drive_/<path below the root>
+    Private Shared Function Copy(ByVal Store As String, ByVal Source As String) As String
+        Return Store & "/Drive_" & Source
+    End Function
+
+    Private Shared Sub BackupNow(ByVal frm As Drarevex.frmMainGUI)
+        frm.btnBackup.PerformClick()
+        Assert.True(WaitFor(Function() Not frm.threadBackup.IsBusy))
+        Application.DoEvents()
+    End Sub
+
+    ' The files the last run of the log lists
+    Private Shared Function LastRun() As String
+        Dim log As String = File.ReadAllText(LogFile())
+        Return log.Substring(log.LastIndexOf("<h2>"))
+    End Function
+
+    <Fact>
+    Public Sub CopyingMirrorsTheSourcesThenCopiesOnlyChanges()
+        Dim frm = Start()
+        Dim src = Sources()
+        Dim store = Path.Combine(Home, "new store")
+        File.WriteAllText(SettingsFile(), SettingsXml("Docs", store, "File copying", TaskXml("Docs", 1, "All (*.*)", src)))
+        frm = Restart(frm)
+
+        BackupNow(frm)
+        Assert.Equal("alpha", File.ReadAllText(Copy(store, src(0) & "/a.txt")))
+        Assert.Equal("beta", File.ReadAllText(Copy(store, src(0) & "/sub/b.doc")))
+        Assert.Equal("delta", File.ReadAllText(Copy(store, src(1) & "/d.txt")))
+        Assert.Equal("echo", File.ReadAllText(Copy(store, src(2))))
+        Assert.Contains("5 item(s)", LastRun())
+        Assert.Contains("<h4>Done!</h4>", LastRun())
+        Assert.Equal(100, frm.progTotal.Value)
+
+        File.WriteAllText(Path.Combine(src(1), "d.txt"), "delta 2")
+        File.SetLastWriteTime(Path.Combine(src(1), "d.txt"), Date.Now.AddMinutes(1))
+        BackupNow(frm)
+        Assert.Equal("delta 2", File.ReadAllText(Copy(store, src(1) & "/d.txt")))
+        Assert.Contains("1 item(s)", LastRun())
+        Assert.Contains(Path.Combine(src(1), "d.txt"), LastRun())
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ZipTightWithPasswordAndNoLog()
+        Dim frm = Start()
+        Dim src = Sources()
+        Dim store = NewFolder("store")
+        File.WriteAllText(SettingsFile(), SettingsXml("Docs", store, "Zip compression - tight", TaskXml("Docs", 1, "*.txt", src)))
+        frm = Restart(frm)
+        frm.tabGUI.SelectedTab = frm.Options
+        Application.DoEvents()
+        Assert.True(frm.chkPassword.Visible)
+        Assert.False(frm.chkIncremental.Enabled)
+        frm.chkPassword.Checked = True
+        frm.txtPassword.Text = "secret"
+        frm.chkSaveLog.Checked = False
+        Assert.Equal("secret", Setting("drarevexbackup/settings/password"))
+        Assert.Equal("True", Setting("drarevexbackup/settings/protected"))
+        frm.tabGUI.SelectedTab = frm.Tasks
+        Application.DoEvents()
+
+        BackupNow(frm)
+        Using zip As New ZipFile(Path.Combine(store, "Docs.zip"))
+            zip.Password = "secret"
+            Dim entries = zip.Cast(Of ZipEntry).ToList()
+            Assert.Equal(3, entries.Count)
+            Assert.True(entries.All(Function(entry) entry.IsCrypted))
+            Dim a = entries.First(Function(entry) entry.Name.EndsWith("src/a.txt"))
+            Using reader As New StreamReader(zip.GetInputStream(a))
+                Assert.Equal("alpha", reader.ReadToEnd())
+            End Using
+        End Using
+        Assert.False(File.Exists(LogFile()))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MasksIncludeOrExclude()
+        Dim frm = Start()
+        Dim src = Sources()
+        Dim store = NewFolder("store")
+        File.WriteAllText(SettingsFile(), SettingsXml("Docs", store, "File copying",
+            TaskXml("Docs", 1, "Documents (*.do?, *.rtf, *.xl?, *.txt, *.htm*, *.pdf)", src(0)),
+            TaskXml("NoTemp", 1, "Exclude temporary files (-*.tmp, -*.bak, -*.log)", src(0))))
+        frm = Restart(frm)
+
+        BackupNow(frm)
+        Assert.True(File.Exists(Copy(store, src(0) & "/sub/b.doc")))
+        Assert.True(File.Exists(Copy(store, src(0) & "/a.txt")))
+        Assert.False(File.Exists(Copy(store, src(0) & "/c.tmp")))
+
+        File.WriteAllText(Path.Combine(src(0), "f.bin"), "f")
+        frm.barTasks.Items(1).Button.PerformClick()
+        BackupNow(frm)
+        Assert.True(File.Exists(Copy(store, src(0) & "/f.bin")))
+        Assert.False(File.Exists(Copy(store, src(0) & "/c.tmp")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CancelAnsweredNoGoesOnAndYesStops()
+        Dim frm = Start()
+        Dim src = NewFolder("src")
+        For i = 1 To 6
+            File.WriteAllBytes(Path.Combine(src, i & ".bin"), New Byte(20000000) {})
+        Next
+        Dim store = NewFolder("store")
+        File.WriteAllText(SettingsFile(), SettingsXml("Big", store, "File copying", TaskXml("Big", 1, "*.*", src)))
+        frm = Restart(frm)
+        Dim cancel As MethodInfo = GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance)
+
+        Dim said = Answering(Sub()
+                                 frm.btnBackup.PerformClick()
+                                 cancel.Invoke(frm.picCancel, {EventArgs.Empty})
+                                 Assert.False(frm.picCancel.Enabled)
+                                 WaitFor(Function() Not frm.threadBackup.IsBusy, 60)
+                             End Sub, DialogResult.No)
+        Assert.Equal({"Do you want to cancel the current backup?"}, said)
+        Assert.Contains("<h4>Done!</h4>", LastRun())
+        Assert.Equal(6, Directory.GetFiles(store, "*.bin", SearchOption.AllDirectories).Length)
+        Application.DoEvents()
+        Assert.True(frm.picCancel.Enabled)
+
+        Directory.Delete(store, True)
+        said = Answering(Sub()
+                             frm.btnBackup.PerformClick()
+                             cancel.Invoke(frm.picCancel, {EventArgs.Empty})
+                             WaitFor(Function() Not frm.threadBackup.IsBusy, 60)
+                         End Sub, DialogResult.Yes)
+        Assert.Equal(1, said.Count)
+        Assert.Contains("Cancelled!", LastRun())
+        Assert.False(Directory.Exists(store) AndAlso Directory.GetFiles(store, "*.bin", SearchOption.AllDirectories).Length = 6)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ScheduledTasksRunAtTheirTimeOneAfterTheOther()
+        If Date.Now.Second > 55 Then Threading.Thread.Sleep(6000)
+        Dim due As String = Date.Now.AddMinutes(1).ToShortTimeString()
+        Dim frm = Start()
+        Dim src = Sources()
+        Dim store = NewFolder("store")
+        Dim daily = TaskXml("Daily", 1, "*.txt", src(0)).Replace("<type>Manual</type>", "<type>Scheduled</type>").Replace("<next>12:00 PM</next>", "<next>" & due & "</next>").Replace("<days>*</days>", "<days>0;1;2;3;4;5;6;</days>")
+        Dim hourly = daily.Replace("Daily", "Hourly").Replace("*.txt", "*.doc").Replace("<every>day(s)</every>", "<every>hour(s)</every>").Replace("<interval>1</interval>", "<interval>2</interval>")
+        File.WriteAllText(SettingsFile(), SettingsXml("*", store, "File copying", daily, hourly))
+        frm = Restart(frm)
+
+        Assert.True(WaitFor(Function() File.Exists(Copy(store, src(0) & "/sub/b.doc")), 100))
+        Assert.True(File.Exists(Copy(store, src(0) & "/a.txt")))
+        Assert.Equal(Date.Now.AddHours(2).ToString("h:00 tt"), Setting("drarevexbackup/tasks/task[@name='Hourly']/next"))
+        frm.Close()
+    End Sub
+
+End Class
