@@ -164,7 +164,7 @@ Public Class BackupTests
         File.WriteAllText(SettingsFile(), SettingsXml("*", store, "File copying", daily, hourly))
         frm = Restart(frm)
 
-        Assert.True(WaitFor(Function() File.Exists(Copy(store, src(0) & "/sub/b.doc")), 100))
+        Assert.True(RunUntil(frm, Function() File.Exists(Copy(store, src(0) & "/sub/b.doc")), 100))
         Assert.True(File.Exists(Copy(store, src(0) & "/a.txt")))
         Assert.Equal(Date.Now.AddHours(2).ToString("h:00 tt"), Setting("drarevexbackup/tasks/task[@name='Hourly']/next"))
         frm.Close()

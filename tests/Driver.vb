@@ -43,6 +43,8 @@ Friend Module Driver
             Directory.CreateDirectory(Path.GetDirectoryName(SettingsFile()))
             File.WriteAllText(SettingsFile(), Xml)
         End If
+        ' Each form's watcher keeps a pool thread asleep; enough threads start the next one at once
+        Threading.ThreadPool.SetMinThreads(100, 100)
         Dim frm As New Drarevex.frmMainGUI()
         frm.Show()
         Application.DoEvents()
@@ -94,6 +96,18 @@ Friend Module Driver
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
+        Return Done()
+    End Function
+
+    ' Runs the form's own message loop, as the program does, until Done holds or Seconds have passed
+    Friend Function RunUntil(ByVal frm As Form, ByVal Done As Func(Of Boolean), ByVal Seconds As Integer) As Boolean
+        Dim until As Date = Date.Now.AddSeconds(Seconds)
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub() If Done() OrElse Date.Now > until Then frm.DialogResult = DialogResult.OK
+        frm.Hide()
+        tmr.Start()
+        frm.ShowDialog()
+        tmr.Dispose()
         Return Done()
     End Function
 
