@@ -94,23 +94,25 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub MasksIncludeOrExclude()
+    Public Sub MasksIncludeOrExcludeInAQueuedRun()
         Dim frm = Start()
         Dim src = Sources()
+        File.WriteAllText(Path.Combine(src(0), "f.bin"), "f")
         Dim store = NewFolder("store")
         File.WriteAllText(SettingsFile(), SettingsXml("Docs", store, "File copying",
             TaskXml("Docs", 1, "Documents (*.do?, *.rtf, *.xl?, *.txt, *.htm*, *.pdf)", src(0)),
             TaskXml("NoTemp", 1, "Exclude temporary files (-*.tmp, -*.bak, -*.log)", src(0))))
         frm = Restart(frm)
 
-        BackupNow(frm)
-        Assert.True(File.Exists(Copy(store, src(0) & "/sub/b.doc")))
-        Assert.True(File.Exists(Copy(store, src(0) & "/a.txt")))
-        Assert.False(File.Exists(Copy(store, src(0) & "/c.tmp")))
-
-        File.WriteAllText(Path.Combine(src(0), "f.bin"), "f")
+        frm.btnBackup.PerformClick()
         frm.barTasks.Items(1).Button.PerformClick()
         BackupNow(frm)
+        Dim log As String = File.ReadAllText(LogFile())
+        Dim docs As String = log.Substring(log.IndexOf("<h2>Docs</h2>"), log.IndexOf("<h2>NoTemp</h2>") - log.IndexOf("<h2>Docs</h2>"))
+        Assert.Contains("2 item(s)", docs)
+        Assert.Contains("sub/b.doc", docs)
+        Assert.DoesNotContain("f.bin", docs)
+        Assert.Contains("f.bin", LastRun())
         Assert.True(File.Exists(Copy(store, src(0) & "/f.bin")))
         Assert.False(File.Exists(Copy(store, src(0) & "/c.tmp")))
         frm.Close()
