@@ -110,69 +110,71 @@ Partial Public Class frmMainGUI
     ' Watches the clock and runs any scheduled tasks
     Private Sub threadWatch_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles threadWatch.DoWork
 
-        ' Each pass sleeps one minute and the worker is restarted on completion. Matching is plain
-        ' string equality, so ScheduledTimes entries must be in the same text form
-        ' ToShortTimeString gives on this machine.
-        Thread.Sleep(TimeSpan.FromMinutes(1))
-        CurrentTime = DateTime.Now.ToShortTimeString
+        ' Each pass sleeps one minute; the worker loops here and never completes, so the backup can
+        ' report its progress through it at any time. Matching is plain string equality, so
+        ' ScheduledTimes entries must be in the same text form ToShortTimeString gives on this machine.
+        Do
+            Thread.Sleep(TimeSpan.FromMinutes(1))
+            CurrentTime = DateTime.Now.ToShortTimeString
 
-        If ScheduledTimes.Contains(CurrentTime) Then
+            If ScheduledTimes.Contains(CurrentTime) Then
 
-            For I As Integer = 0 To ScheduledTimes.Count - 1
+                For I As Integer = 0 To ScheduledTimes.Count - 1
 
-                If ScheduledTimes(I).ToString = CurrentTime Then
+                    If ScheduledTimes(I).ToString = CurrentTime Then
 
-                    If Working = False Then
+                        If Working = False Then
 
-                        ' DayOfWeek counts 0 for Sunday to 6 for Saturday. The days text is
-                        ' searched for that digit, so "135" runs on Monday, Wednesday and Friday.
-                        Dim Today As Integer = DateTime.Now.DayOfWeek
-                        If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/days/text()").Value.Contains(Today.ToString) Then
+                            ' DayOfWeek counts 0 for Sunday to 6 for Saturday. The days text is
+                            ' searched for that digit, so "135" runs on Monday, Wednesday and Friday.
+                            Dim Today As Integer = DateTime.Now.DayOfWeek
+                            If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/days/text()").Value.Contains(Today.ToString) Then
 
-                            ' Set before the backup starts, so any other task due while it runs is
-                            ' queued in MissedTasks instead of started.
-                            Working = True
-                            CurrentTask = ScheduledTasks(I).ToString
+                                ' Set before the backup starts, so any other task due while it runs is
+                                ' queued in MissedTasks instead of started.
+                                Working = True
+                                CurrentTask = ScheduledTasks(I).ToString
 
-                            ' Hourly tasks move their next time forward, both in the saved XML and
-                            ' in ScheduledTimes(I), so a later pass matches the new time. Daily
-                            ' tasks keep the same time.
-                            If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/every/text()").Value = "hour(s)" Then
+                                ' Hourly tasks move their next time forward, both in the saved XML and
+                                ' in ScheduledTimes(I), so a later pass matches the new time. Daily
+                                ' tasks keep the same time.
+                                If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/every/text()").Value = "hour(s)" Then
 
-                                XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value = NextTime(CType(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/interval/text()").Value, Integer))
-                                XMLFile.Save(XMLFileName)
+                                    XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value = NextTime(CType(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/interval/text()").Value, Integer))
+                                    XMLFile.Save(XMLFileName)
 
-                                ScheduledTimes(I) = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value
+                                    ScheduledTimes(I) = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value
 
-                            End If 'EVERY
+                                End If 'EVERY
 
-                            progFile.Value = 0
-                            progTotal.Value = 0
-                            threadBackup.RunWorkerAsync()
-                        End If 'DAY
+                                progFile.Value = 0
+                                progTotal.Value = 0
+                                threadBackup.RunWorkerAsync()
+                            End If 'DAY
 
-                    Else
+                        Else
 
-                        Dim Today As Integer = DateTime.Now.DayOfWeek
-                        If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/days/text()").Value.Contains(Today.ToString) Then
-                            MissedTasks.Add(ScheduledTasks(I).ToString)
+                            Dim Today As Integer = DateTime.Now.DayOfWeek
+                            If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/days/text()").Value.Contains(Today.ToString) Then
+                                MissedTasks.Add(ScheduledTasks(I).ToString)
 
-                            ' The hourly schedule still advances for a queued task, so its next
-                            ' run time keeps moving while it waits.
-                            If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/every/text()").Value = "hour(s)" Then
-                                XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value = NextTime(CType(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/interval/text()").Value, Integer))
-                                XMLFile.Save(XMLFileName)
+                                ' The hourly schedule still advances for a queued task, so its next
+                                ' run time keeps moving while it waits.
+                                If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/every/text()").Value = "hour(s)" Then
+                                    XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value = NextTime(CType(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/interval/text()").Value, Integer))
+                                    XMLFile.Save(XMLFileName)
 
-                                ScheduledTimes(I) = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value
-                            End If ' EVERY
-                        End If
-                    End If ' WORKING
+                                    ScheduledTimes(I) = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value
+                                End If ' EVERY
+                            End If
+                        End If ' WORKING
 
-                End If 'SCHEDULE
+                    End If 'SCHEDULE
 
-            Next I
+                Next I
 
-        End If 'SCHEDULE
+            End If 'SCHEDULE
+        Loop
 
     End Sub
 
@@ -194,7 +196,7 @@ Partial Public Class frmMainGUI
     End Sub
 
     Private Sub threadWatch_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles threadWatch.RunWorkerCompleted
-        ' Restarting on completion turns the one-minute DoWork into a continuous polling loop.
+        ' DoWork loops on its own and ends only when a pass fails; it is then started again.
         threadWatch.RunWorkerAsync()
     End Sub
 #End Region

@@ -160,14 +160,34 @@ Public Class BackupTests
         Dim due As String = Date.Now.AddMinutes(1).ToShortTimeString()
         Dim frm = Start()
         Dim src = Sources()
+        ' Text that zips slowly when tight, so Backup Now! outlasts the watcher's pass
+        Dim big = NewFolder("big"), random As New Random()
+        For i = 1 To 24
+            File.WriteAllText(Path.Combine(big, i & ".txt"), New String(Enumerable.Range(0, 1000000).Select(Function(n) "abcd"(random.Next(4))).ToArray()))
+        Next
         Dim store = NewFolder("store")
         Dim daily = TaskXml("Daily", 1, "*.txt", src(0)).Replace("<type>Manual</type>", "<type>Scheduled</type>").Replace("<next>12:00 PM</next>", "<next>" & due & "</next>").Replace("<days>*</days>", "<days>0;1;2;3;4;5;6;</days>")
         Dim hourly = daily.Replace("Daily", "Hourly").Replace("*.txt", "*.doc").Replace("<every>day(s)</every>", "<every>hour(s)</every>").Replace("<interval>1</interval>", "<interval>2</interval>")
-        File.WriteAllText(SettingsFile(), SettingsXml("*", store, "File copying", daily, hourly))
+        File.WriteAllText(SettingsFile(), SettingsXml("Big", store, "Zip compression - tight", TaskXml("Big", 1, "*.*", big), daily, hourly))
         frm = Restart(frm)
+        ' Backup Now! eight seconds before the watcher's pass ends, so the pass comes while it runs; the
+        ' form's thread is busy as the pass ends, as it is when progress reports pile up
+        WaitFor(Function() False, 52)
+        frm.btnBackup.PerformClick()
+        WaitFor(Function() False, 6)
+        Threading.Thread.Sleep(4000)
 
-        Assert.True(RunUntil(frm, Function() File.Exists(Copy(store, src(0) & "/sub/b.doc")), 100))
-        Assert.True(File.Exists(Copy(store, src(0) & "/a.txt")))
+        Assert.True(RunUntil(frm, Function() File.Exists(Path.Combine(store, "Hourly.zip")) AndAlso Not frm.threadBackup.IsBusy, 150))
+        Using zip As New ZipFile(Path.Combine(store, "Big.zip"))
+            Assert.True(zip.TestArchive(True))
+            Assert.Equal(24, zip.Count)
+        End Using
+        Dim log As String = File.ReadAllText(LogFile())
+        Assert.Contains("<h4>Done!</h4>", log.Substring(log.IndexOf("<h2>Big</h2>"), log.IndexOf("<h2>Daily</h2>") - log.IndexOf("<h2>Big</h2>")))
+        Assert.True(log.IndexOf("<h2>Daily</h2>") < log.IndexOf("<h2>Hourly</h2>"))
+        Using zip As New ZipFile(Path.Combine(store, "Daily.zip"))
+            Assert.Equal(New String() {"a.txt"}, zip.Cast(Of ZipEntry).Select(Function(entry) Path.GetFileName(entry.Name)).ToArray())
+        End Using
         Assert.Equal(Date.Now.AddHours(2).ToString("h:00 tt"), Setting("drarevexbackup/tasks/task[@name='Hourly']/next"))
         frm.Close()
     End Sub
