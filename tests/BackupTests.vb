@@ -156,8 +156,6 @@ Public Class BackupTests
 
     <Fact>
     Public Sub ScheduledTasksRunAtTheirTimeOneAfterTheOther()
-        If Date.Now.Second > 55 Then Threading.Thread.Sleep(6000)
-        Dim due As String = Date.Now.AddMinutes(1).ToShortTimeString()
         Dim frm = Start()
         Dim src = Sources()
         ' Text that zips slowly when tight, so Backup Now! outlasts the watcher's pass
@@ -165,6 +163,8 @@ Public Class BackupTests
         For i = 1 To 24
             File.WriteAllText(Path.Combine(big, i & ".txt"), New String(Enumerable.Range(0, 1000000).Select(Function(n) "abcd"(random.Next(4))).ToArray()))
         Next
+        If Date.Now.Second > 55 Then Threading.Thread.Sleep(6000)
+        Dim due As String = Date.Now.AddMinutes(1).ToShortTimeString()
         Dim store = NewFolder("store")
         Dim daily = TaskXml("Daily", 1, "*.txt", src(0)).Replace("<type>Manual</type>", "<type>Scheduled</type>").Replace("<next>12:00 PM</next>", "<next>" & due & "</next>").Replace("<days>*</days>", "<days>0;1;2;3;4;5;6;</days>")
         Dim hourly = daily.Replace("Daily", "Hourly").Replace("*.txt", "*.doc").Replace("<every>day(s)</every>", "<every>hour(s)</every>").Replace("<interval>1</interval>", "<interval>2</interval>")
