@@ -150,13 +150,13 @@ Partial Public Class frmMainGUI
 
         ' The old schedule entry is dropped under the old name before the rename below. A new
         ' entry is added again further down under the new name.
-        If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/type/text()").Value = "Scheduled" Then
+        If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/type/text()").Value = "Scheduled" Then
             ' The match index found in ScheduledTasks is also used for ScheduledTimes, since the
             ' two lists are kept in step. Only the first matching name is taken out.
             For i = 0 To ScheduledTasks.Count - 1
                 If ScheduledTasks(i).ToString = barTasks.SelectedItem.Text Then
                     ScheduledTasks.Remove(ScheduledTasks(i))
-                    ScheduledTimes.Remove(ScheduledTimes(i))
+                    ScheduledTimes.RemoveAt(i)
                     Exit For
                 End If
             Next i
@@ -164,21 +164,21 @@ Partial Public Class frmMainGUI
 
         ' get the task and edit the data
         Dim tasknode As XmlElement
-        tasknode = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']")
+        tasknode = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]")
         ' The XML name must change before the tab text on the next line, because every later
         ' lookup in this method finds the task by the tab text.
         tasknode.SetAttribute("name", txtEditName.Text)  ' the new name
         barTasks.SelectedItem.Text = txtEditName.Text    ' change the tab name
         barTasks.SelectedItem.IconIndex = CInt(picIcon.Tag)  ' change the icon
-        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/img/text()").Value = picIcon.Tag.ToString  ' change the number to update the icons
+        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/img/text()").Value = picIcon.Tag.ToString  ' change the number to update the icons
         If schedManual.Checked = True Then
-            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/type/text()").Value = "Manual"
+            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/type/text()").Value = "Manual"
         Else
-            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/type/text()").Value = "Scheduled"
+            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/type/text()").Value = "Scheduled"
         End If
-        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/interval/text()").Value = cboInterval.Text
-        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/every/text()").Value = cboWhen.Text
-        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/time/text()").Value = cboDate.Text
+        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/interval/text()").Value = cboInterval.Text
+        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/every/text()").Value = cboWhen.Text
+        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/time/text()").Value = cboDate.Text
         ' determine which days are selected
         Dim days As String = vbNullString
         For i = 0 To 6
@@ -186,20 +186,20 @@ Partial Public Class frmMainGUI
         Next i
 
         If Len(days) > 0 Then
-            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/days/text()").Value = days
+            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/days/text()").Value = days
         Else
-            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/days/text()").Value = "*"
+            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/days/text()").Value = "*"
         End If
-        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/mask/text()").Value = cboMasks.Text
+        XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/mask/text()").Value = cboMasks.Text
 
         ' if it's scheduled, get the schedule time and round it off
         ' if it's to run every few days, include the current date
         If cboWhen.Text = "day(s)" Then
             ' For "day(s)" the cboDate text is stored as the next run, whether the task is manual
             ' or scheduled.
-            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/next/text()").Value = cboDate.Text
+            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/next/text()").Value = cboDate.Text
         Else
-            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/next/text()").Value = RoundTime()
+            XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/next/text()").Value = RoundTime()
         End If
 
         ' add the task to the scheduled tasks if necessary
@@ -214,7 +214,7 @@ Partial Public Class frmMainGUI
         End If
 
         ' get the task node and remove all sources
-        tasknode = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']")
+        tasknode = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]")
         Dim sourcelist As XmlNodeList = tasknode.GetElementsByTagName("source")
 
         ' GetElementsByTagName returns a live list that shrinks as sources are removed, so removal
@@ -275,12 +275,12 @@ Partial Public Class frmMainGUI
 
         ' The type is looked up by the selected tab, not by TaskName. btnRemove_Click always
         ' passes the selected tab's name, so both refer to the same task.
-        If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/type/text()").Value = "Scheduled" Then
+        If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/type/text()").Value = "Scheduled" Then
             'remove the scheduled time
             For i = 0 To ScheduledTasks.Count - 1
                 If ScheduledTasks(i).ToString = TaskName Then
                     ScheduledTasks.Remove(ScheduledTasks(i))
-                    ScheduledTimes.Remove(ScheduledTimes(i))
+                    ScheduledTimes.RemoveAt(i)
                     Exit For
                 End If
             Next i
@@ -288,7 +288,7 @@ Partial Public Class frmMainGUI
 
         'fetch the XML and remove the task
         Dim child As XmlNode
-        child = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & TaskName & "']")
+        child = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(TaskName) & "]")
         ' The schedule entry is cleared above first because the type lookup there needs the task
         ' node to still exist.
         child.ParentNode.RemoveChild(child)
@@ -398,8 +398,9 @@ Partial Public Class frmMainGUI
     '-----------------------------------------------------------------------------------
     '-----------------------------------------------------------------------------------
     Private Sub txtPassword_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPassword.TextChanged
-        ' A new file's password element is empty and has no text node, so InnerText is set.
-        XMLFile.SelectSingleNode("drarevexbackup/settings/password").InnerText = txtPassword.Text
+        ' A new file's password element is empty and has no text node, so InnerText is set. The
+        ' password is kept encrypted for this user (DPAPI), not as plain text.
+        XMLFile.SelectSingleNode("drarevexbackup/settings/password").InnerText = Convert.ToBase64String(Security.Cryptography.ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(txtPassword.Text), Nothing, Security.Cryptography.DataProtectionScope.CurrentUser))
         XMLFile.Save(XMLFileName)
     End Sub
 
@@ -488,10 +489,10 @@ Partial Public Class frmMainGUI
         txtEditName.Text = barTasks.SelectedItem.Text
 
         ' show the icon
-        lvIcons.Items(CInt(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/img").InnerText)).Selected = True
+        lvIcons.Items(CInt(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/img").InnerText)).Selected = True
         ' Tag is set to the stored string so the icon check in step 4 passes without picking the
         ' icon again. EditTask converts it back with CInt.
-        picIcon.Tag = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/img").InnerText
+        picIcon.Tag = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/img").InnerText
 
         ' fast forward to the first pane
         pnlTaskStep1.BringToFront()
@@ -730,7 +731,7 @@ Partial Public Class frmMainGUI
                     ' if there are no sources in the list, load them from the file
                     If lstSources.Items.Count = 0 Then
                         Dim docnode As XmlElement
-                        docnode = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']")
+                        docnode = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]")
                         Dim sourcelist As XmlNodeList = docnode.GetElementsByTagName("source")
 
                         ' add all the sources from the file to the list
@@ -742,25 +743,40 @@ Partial Public Class frmMainGUI
                         lstSources.SelectedItem = lstSources.Items(0)
 
                         ' load the masks
-                        cboMasks.Text = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/mask").InnerText
+                        cboMasks.Text = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/mask").InnerText
                     End If
 
                     ' they just selected the task to edit
                     btnBack.Enabled = True
                     pnlTaskStep2.BringToFront()
                 Case 2
+                    ' the sources must pass the same checks as a new task's
+                    If lstSources.Items.Count = 0 Then
+                        MessageBox.Show("There are no sources added.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        NewTaskStep = NewTaskStep - 1
+                        Exit Sub
+                    End If
+                    For Each mask As String In cboMasks.Text.Split(",".ToCharArray())
+                        If mask.Length = 0 Then Exit For
+                        If cboMasks.Text.Contains("-*") AndAlso mask.Contains("-*") = False Then
+                            MessageBox.Show("You can not combine an exclude mask (-*.*) with an include mask (*.*).  Check your mask settings.", "Drarevex Backup", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            NewTaskStep = NewTaskStep - 1
+                            Exit Sub
+                        End If
+                    Next
+
                     ' load in the data
-                    If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/type").InnerText = "Scheduled" Then
+                    If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/type").InnerText = "Scheduled" Then
                         schedEvery.Checked = True
                     Else
                         schedManual.Checked = True
                     End If
 
-                    Dim days As String = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/days").InnerText
+                    Dim days As String = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/days").InnerText
 
-                    cboInterval.Text = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/interval").InnerText
-                    cboWhen.Text = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/every").InnerText
-                    cboDate.Text = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & barTasks.SelectedItem.Text & "']/time").InnerText
+                    cboInterval.Text = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/interval").InnerText
+                    cboWhen.Text = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/every").InnerText
+                    cboDate.Text = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(barTasks.SelectedItem.Text) & "]/time").InnerText
 
                     ' if the days are just everyday, don't check all the boxes
                     If days <> "*" Then

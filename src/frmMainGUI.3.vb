@@ -44,7 +44,8 @@ Partial Public Class frmMainGUI
                     pnlTaskStep2.BringToFront()
                 Else
                     ' With txtNewTask hidden, the second panel is skipped. The count drops here
-                    ' and again below, landing on the first panel.
+                    ' and again below, landing on the first panel, where Back is off.
+                    btnBack.Enabled = False
                     pnlTaskStep1.BringToFront()
                     NewTaskStep -= 1
                 End If
@@ -128,7 +129,7 @@ Partial Public Class frmMainGUI
                             ' DayOfWeek counts 0 for Sunday to 6 for Saturday. The days text is
                             ' searched for that digit, so "135" runs on Monday, Wednesday and Friday.
                             Dim Today As Integer = DateTime.Now.DayOfWeek
-                            If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/days/text()").Value.Contains(Today.ToString) Then
+                            If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/days/text()").Value.Contains(Today.ToString) Then
 
                                 ' Set before the backup starts, so any other task due while it runs is
                                 ' queued in MissedTasks instead of started.
@@ -138,33 +139,37 @@ Partial Public Class frmMainGUI
                                 ' Hourly tasks move their next time forward, both in the saved XML and
                                 ' in ScheduledTimes(I), so a later pass matches the new time. Daily
                                 ' tasks keep the same time.
-                                If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/every/text()").Value = "hour(s)" Then
+                                If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/every/text()").Value = "hour(s)" Then
 
-                                    XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value = NextTime(CType(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/interval/text()").Value, Integer))
+                                    XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/next/text()").Value = NextTime(CType(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/interval/text()").Value, Integer))
                                     XMLFile.Save(XMLFileName)
 
-                                    ScheduledTimes(I) = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value
+                                    ScheduledTimes(I) = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/next/text()").Value
 
                                 End If 'EVERY
 
-                                progFile.Value = 0
-                                progTotal.Value = 0
-                                threadBackup.RunWorkerAsync()
+                                ' Started on the form's thread, which owns the progress bars and runs
+                                ' the backup's completion.
+                                Me.Invoke(New MethodInvoker(Sub()
+                                                                progFile.Value = 0
+                                                                progTotal.Value = 0
+                                                                threadBackup.RunWorkerAsync()
+                                                            End Sub))
                             End If 'DAY
 
                         Else
 
                             Dim Today As Integer = DateTime.Now.DayOfWeek
-                            If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/days/text()").Value.Contains(Today.ToString) Then
+                            If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/days/text()").Value.Contains(Today.ToString) Then
                                 MissedTasks.Add(ScheduledTasks(I).ToString)
 
                                 ' The hourly schedule still advances for a queued task, so its next
                                 ' run time keeps moving while it waits.
-                                If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/every/text()").Value = "hour(s)" Then
-                                    XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value = NextTime(CType(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/interval/text()").Value, Integer))
+                                If XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/every/text()").Value = "hour(s)" Then
+                                    XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/next/text()").Value = NextTime(CType(XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/interval/text()").Value, Integer))
                                     XMLFile.Save(XMLFileName)
 
-                                    ScheduledTimes(I) = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & ScheduledTasks(I).ToString & "']/next/text()").Value
+                                    ScheduledTimes(I) = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(ScheduledTasks(I).ToString) & "]/next/text()").Value
                                 End If ' EVERY
                             End If
                         End If ' WORKING
@@ -205,14 +210,21 @@ Partial Public Class frmMainGUI
     ' Backup files
     Private Sub threadBackup_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles threadBackup.DoWork
 
-        ' Incremental and Destination are read once here. Other form options are read later,
-        ' during the run.
-        Dim Incremental As Boolean = chkIncremental.Checked
-        Dim Destination As String = txtStore.Text
-        Dim Mask As String = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & CurrentTask & "']/mask/text()").Value
+        ' The form's options are read once here, on the form's thread that owns the controls.
+        Dim Incremental, IncrementalEnabled, SaveLog, PasswordProtect As Boolean
+        Dim Destination As String = Nothing, Password As String = Nothing
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Incremental = chkIncremental.Checked
+                                        IncrementalEnabled = chkIncremental.Enabled
+                                        SaveLog = chkSaveLog.Checked
+                                        PasswordProtect = chkPassword.Checked
+                                        Destination = txtStore.Text
+                                        Password = txtPassword.Text
+                                    End Sub))
+        Dim Mask As String = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(CurrentTask) & "]/mask/text()").Value
         Dim NewMask As String
-        Dim xmlTask As Xml.XmlElement
-        Dim xmlSource As Xml.XmlNodeList
+        Dim xmlTask As System.Xml.XmlElement
+        Dim xmlSource As System.Xml.XmlNodeList
         Dim maskTo As Integer
         Dim maskFrom As Integer
         Dim Files As New ArrayList
@@ -224,7 +236,7 @@ Partial Public Class frmMainGUI
         Dim ExclusionList As ArrayList
         Dim RemoveExclusion As String
 
-        xmlTask = CType(Me.XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name='" & CurrentTask & "']"), Xml.XmlElement)
+        xmlTask = CType(Me.XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(CurrentTask) & "]"), System.Xml.XmlElement)
         xmlSource = xmlTask.GetElementsByTagName("source")
 
         'Scan the array of source(s) and if the source is a directory, get the files and put them into an array
@@ -280,7 +292,7 @@ Partial Public Class frmMainGUI
 
                     ' The incremental check applies only while its checkbox is enabled. Otherwise
                     ' every file is taken.
-                    If chkIncremental.Enabled = True Then
+                    If IncrementalEnabled = True Then
                         If Incremental = True Then
                             ' The drive letter becomes a folder and the whole path below the
                             ' root is appended. Example: "D:\Docs\a.txt" with "E:\Backup" maps to
@@ -307,7 +319,7 @@ Partial Public Class frmMainGUI
                 Dim singleFile As String = xmlSource.Item(I).InnerText
                 'isn't checking if file has changed, only adds it if it's newer or doesn't exist
 
-                If chkIncremental.Enabled = True Then
+                If IncrementalEnabled = True Then
                     If Incremental = True Then
                         drive = Path.GetPathRoot(singleFile).Substring(0, 1)
                         If File.Exists(Destination & "\Drive_" & drive & singleFile.Substring(Path.GetPathRoot(singleFile).TrimEnd("\"c).Length)) = False OrElse File.GetLastWriteTime(singleFile) > File.GetLastWriteTime(Destination & "\Drive_" & drive & singleFile.Substring(Path.GetPathRoot(singleFile).TrimEnd("\"c).Length)).AddSeconds(1) Then
@@ -335,307 +347,317 @@ Partial Public Class frmMainGUI
 
         If Mode = "File copying" Then
 
-            If chkSaveLog.Checked AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
-            Dim SWLog As StreamWriter = If(chkSaveLog.Checked, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
-            SWLog.Write("<h2>" & CurrentTask & "</h2>")
-            SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-            SWLog.Write(BackupFiles.Count.ToString & " item(s)")
-            SWLog.Write("<h4>Added</h4>")
-            SWLog.Write("<p id = small>")
+            If SaveLog AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
+            Using SWLog As StreamWriter = If(SaveLog, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
+                SWLog.Write("<h2>" & CurrentTask & "</h2>")
+                SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                SWLog.Write(BackupFiles.Count.ToString & " item(s)")
+                SWLog.Write("<h4>Added</h4>")
+                SWLog.Write("<p id = small>")
 
-            For I = 0 To BackupFiles.Count - 1
+                For I = 0 To BackupFiles.Count - 1
 
-                ' A cancel needs a pending request, the CancelBackup flag and a Yes answer. The
-                ' flag is cleared on every file either way, so one request asks only once, even
-                ' after No.
-                If threadBackup.CancellationPending AndAlso CancelBackup AndAlso MessageBox.Show("Do you want to cancel the current backup?", "Drarevex Backup", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    CancelBackup = False
-                    SWLog.Write("<h4>Cancelled! [Backed up " & I.ToString & " files]</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-                    SWLog.Write("<p id = small>")
-                    SWLog.Write(Destination)
-                    SWLog.Close()
+                    ' A cancel needs a pending request, the CancelBackup flag and a Yes answer. The
+                    ' flag is cleared on every file either way, so one request asks only once, even
+                    ' after No.
+                    If threadBackup.CancellationPending AndAlso CancelBackup AndAlso MessageBox.Show("Do you want to cancel the current backup?", "Drarevex Backup", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                        CancelBackup = False
+                        SWLog.Write("<h4>Cancelled! [Backed up " & I.ToString & " files]</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                        SWLog.Write("<p id = small>")
+                        SWLog.Write(Destination)
+                        SWLog.Close()
+                        FilePercent = 0
+                        ' Marks the run cancelled. RunWorkerCompleted still runs and starts any queued
+                        ' task.
+                        e.Cancel = True
+                        Exit Sub
+                    Else
+                        CancelBackup = False
+                    End If
+
+                    drive = Path.GetPathRoot(BackupFiles.Item(I).ToString).Substring(0, 1)
                     FilePercent = 0
-                    ' Marks the run cancelled. RunWorkerCompleted still runs and starts any queued
-                    ' task.
-                    e.Cancel = True
-                    Exit Sub
-                Else
-                    CancelBackup = False
-                End If
+                    CurrentFile = Path.GetFileName(BackupFiles.Item(I).ToString)
+                    Me.threadWatch.ReportProgress(1)
+                    BackupFile(BackupFiles.Item(I).ToString, Destination & "\Drive_" & drive & BackupFiles.Item(I).ToString.Substring(Path.GetPathRoot(BackupFiles.Item(I).ToString).TrimEnd("\"c).Length))
+                    ' Copies the source's write time onto the backup, so the incremental comparison
+                    ' sees them as equal on the next run.
+                    File.SetLastWriteTime(Destination & "\Drive_" & drive & BackupFiles.Item(I).ToString.Substring(Path.GetPathRoot(BackupFiles.Item(I).ToString).TrimEnd("\"c).Length), File.GetLastWriteTime(BackupFiles.Item(I).ToString))
+                    ' Integer percent of files done. Example: 3 of 8 files gives 37.
+                    TotalProgress = (I + 1) * 100 \ BackupFiles.Count
+                    SWLog.Write(BackupFiles.Item(I).ToString & "<br>")
 
-                drive = Path.GetPathRoot(BackupFiles.Item(I).ToString).Substring(0, 1)
-                FilePercent = 0
-                CurrentFile = Path.GetFileName(BackupFiles.Item(I).ToString)
-                Me.threadWatch.ReportProgress(1)
-                BackupFile(BackupFiles.Item(I).ToString, Destination & "\Drive_" & drive & BackupFiles.Item(I).ToString.Substring(Path.GetPathRoot(BackupFiles.Item(I).ToString).TrimEnd("\"c).Length))
-                ' Copies the source's write time onto the backup, so the incremental comparison
-                ' sees them as equal on the next run.
-                File.SetLastWriteTime(Destination & "\Drive_" & drive & BackupFiles.Item(I).ToString.Substring(Path.GetPathRoot(BackupFiles.Item(I).ToString).TrimEnd("\"c).Length), File.GetLastWriteTime(BackupFiles.Item(I).ToString))
-                ' Integer percent of files done. Example: 3 of 8 files gives 37.
-                TotalProgress = (I + 1) * 100 \ BackupFiles.Count
-                SWLog.Write(BackupFiles.Item(I).ToString & "<br>")
+                Next I
 
-            Next I
-
-            SWLog.Write("<h4>Done!</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-            SWLog.Write("<p id = small>")
-            SWLog.Write(Destination)
-            SWLog.Close()
+                SWLog.Write("<h4>Done!</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                SWLog.Write("<p id = small>")
+                SWLog.Write(Destination)
+                SWLog.Close()
+            End Using
 
         ElseIf Mode = "Zip compression - fast" Then
 
             'FileOutput
             Dim SaveTo As String = Destination & "\" & CurrentTask & ".zip"
             ' File.Create replaces any archive from an earlier run of this task.
-            Dim ZOutStream As ZipOutputStream = New ZipOutputStream(File.Create(SaveTo))
+            Using ZOutStream As ZipOutputStream = New ZipOutputStream(File.Create(SaveTo))
 
-            'Compress
-            Dim FilesAdded As Integer = 0
+                'Compress
+                Dim FilesAdded As Integer = 0
 
-            ' Deflate levels range from 0 to 9. The three modes use 3, 6 and 9.
-            ZOutStream.SetLevel(3)
+                ' Deflate levels range from 0 to 9. The three modes use 3, 6 and 9.
+                ZOutStream.SetLevel(3)
 
-            If chkPassword.Checked Then
-                ' Set before any entry is added, so every entry is encrypted with it.
-                ZOutStream.Password = txtPassword.Text
-            End If
+                If PasswordProtect Then
+                    ' Set before any entry is added, so every entry is encrypted with it.
+                    ZOutStream.Password = Password
+                End If
 
-            If chkSaveLog.Checked AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
-            Dim SWLog As StreamWriter = If(chkSaveLog.Checked, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
-            SWLog.Write("<h2>" & CurrentTask & "</h2>")
-            SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-            SWLog.Write(BackupFiles.Count.ToString & " item(s)")
-            SWLog.Write("<h4>Added</h4>")
-            SWLog.Write("<p id = small>")
+                If SaveLog AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
+                Using SWLog As StreamWriter = If(SaveLog, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
+                    SWLog.Write("<h2>" & CurrentTask & "</h2>")
+                    SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                    SWLog.Write(BackupFiles.Count.ToString & " item(s)")
+                    SWLog.Write("<h4>Added</h4>")
+                    SWLog.Write("<p id = small>")
 
-            For Each SourceFile As String In BackupFiles
+                    For Each SourceFile As String In BackupFiles
 
-                If threadBackup.CancellationPending AndAlso CancelBackup AndAlso MessageBox.Show("Do you want to cancel the current backup?", "Drarevex Backup", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    CancelBackup = False
-                    SWLog.Write("<h4>Cancelled! [Backed up " & FilesAdded.ToString & " files]</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                        If threadBackup.CancellationPending AndAlso CancelBackup AndAlso MessageBox.Show("Do you want to cancel the current backup?", "Drarevex Backup", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                            CancelBackup = False
+                            SWLog.Write("<h4>Cancelled! [Backed up " & FilesAdded.ToString & " files]</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                            SWLog.Write("<p id = small>")
+                            SWLog.Write(SaveTo)
+
+                            SWLog.Close()
+
+                            ZOutStream.Finish()
+                            ZOutStream.Close()
+
+                            FilePercent = 0
+                            e.Cancel = True
+                            Exit Sub
+                        Else
+                            CancelBackup = False
+                        End If
+
+                        CurrentFile = Path.GetFileName(SourceFile)
+                        Me.threadWatch.ReportProgress(1)
+
+                        Using FStream As FileStream = IO.File.OpenRead(SourceFile)
+
+                            ' A VB upper bound of 2048 allocates 2049 bytes.
+                            Dim CBuffer(2048) As Byte
+                            Dim BytesRead As Integer
+
+                            BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
+
+                            ' The drive letter becomes a folder, as in file copying: "D:\Docs\a.txt" is entered
+                            ' as "Drive_D\Docs\a.txt".
+                            Dim CEntry As ZipEntry = New ZipEntry("Drive_" & Path.GetPathRoot(SourceFile).Substring(0, 1) & SourceFile.Substring(Path.GetPathRoot(SourceFile).TrimEnd("\"c).Length))
+                            ' The entry is stamped with the archiving time, not the source file's write time.
+                            CEntry.DateTime = Date.Now
+                            ZOutStream.PutNextEntry(CEntry)
+
+                            While BytesRead > 0
+
+                                ZOutStream.Write(CBuffer, 0, BytesRead)
+                                ' An empty file never enters this loop because its first read returns 0, so
+                                ' Length is never 0 here. Example: 1024 of 4096 bytes gives 25.
+                                FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
+                                Me.threadWatch.ReportProgress(1)
+
+                                BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
+
+                            End While
+
+                            FStream.Close()
+                        End Using
+
+                        'progress
+                        FilesAdded += 1
+                        TotalProgress = FilesAdded * 100 \ BackupFiles.Count
+
+                        SWLog.Write(SourceFile & "<br>")
+
+                    Next
+
+                    SWLog.Write("<h4>Done!</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
                     SWLog.Write("<p id = small>")
                     SWLog.Write(SaveTo)
 
                     SWLog.Close()
+                End Using
 
-                    ZOutStream.Finish()
-                    ZOutStream.Close()
-
-                    FilePercent = 0
-                    e.Cancel = True
-                    Exit Sub
-                Else
-                    CancelBackup = False
-                End If
-
-                CurrentFile = Path.GetFileName(SourceFile)
-                Me.threadWatch.ReportProgress(1)
-
-                Dim FStream As FileStream = IO.File.OpenRead(SourceFile)
-
-                ' A VB upper bound of 2048 allocates 2049 bytes.
-                Dim CBuffer(2048) As Byte
-                Dim BytesRead As Integer
-
-                BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
-
-                ' Only "C:" is turned into a folder name. A file on another drive keeps its "X:"
-                ' prefix in the entry name.
-                Dim CEntry As ZipEntry = New ZipEntry(SourceFile.Replace("C:", "Drive_C"))
-                ' The entry is stamped with the archiving time, not the source file's write time.
-                CEntry.DateTime = Date.Now
-                ZOutStream.PutNextEntry(CEntry)
-
-                While BytesRead > 0
-
-                    ZOutStream.Write(CBuffer, 0, BytesRead)
-                    ' An empty file never enters this loop because its first read returns 0, so
-                    ' Length is never 0 here. Example: 1024 of 4096 bytes gives 25.
-                    FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
-                    Me.threadWatch.ReportProgress(1)
-
-                    BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
-
-                End While
-
-                FStream.Close()
-
-                'progress
-                FilesAdded += 1
-                TotalProgress = FilesAdded * 100 \ BackupFiles.Count
-
-                SWLog.Write(SourceFile & "<br>")
-
-            Next
-
-            SWLog.Write("<h4>Done!</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-            SWLog.Write("<p id = small>")
-            SWLog.Write(SaveTo)
-
-            SWLog.Close()
-
-            ' Finish writes the archive's central directory after the last entry.
-            ZOutStream.Finish()
-            ZOutStream.Close()
+                ' Finish writes the archive's central directory after the last entry.
+                ZOutStream.Finish()
+                ZOutStream.Close()
+            End Using
             Me.threadWatch.ReportProgress(1)
 
         ElseIf Mode = "Zip compression - optimal" Then
 
             'FileOutput
             Dim SaveTo As String = Destination & "\" & CurrentTask & ".zip"
-            Dim ZOutStream As ZipOutputStream = New ZipOutputStream(File.Create(SaveTo))
+            Using ZOutStream As ZipOutputStream = New ZipOutputStream(File.Create(SaveTo))
 
-            'Compress
-            Dim FilesAdded As Integer = 0
+                'Compress
+                Dim FilesAdded As Integer = 0
 
-            ZOutStream.SetLevel(6)
+                ZOutStream.SetLevel(6)
 
-            If chkPassword.Checked Then
-                ZOutStream.Password = txtPassword.Text
-            End If
-            If chkSaveLog.Checked AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
-            Dim SWLog As StreamWriter = If(chkSaveLog.Checked, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
-            SWLog.Write("<h2>" & CurrentTask & "</h2>")
-            SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-            SWLog.Write(BackupFiles.Count.ToString & " item(s)")
-            SWLog.Write("<h4>Added</h4>")
-            SWLog.Write("<p id = small>")
+                If PasswordProtect Then
+                    ZOutStream.Password = Password
+                End If
+                If SaveLog AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
+                Using SWLog As StreamWriter = If(SaveLog, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
+                    SWLog.Write("<h2>" & CurrentTask & "</h2>")
+                    SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                    SWLog.Write(BackupFiles.Count.ToString & " item(s)")
+                    SWLog.Write("<h4>Added</h4>")
+                    SWLog.Write("<p id = small>")
 
-            For Each SourceFile As String In BackupFiles
+                    For Each SourceFile As String In BackupFiles
 
-                If threadBackup.CancellationPending AndAlso CancelBackup AndAlso MessageBox.Show("Do you want to cancel the current backup?", "Drarevex Backup", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    CancelBackup = False
-                    SWLog.Write("<h4>Cancelled! [Backed up " & FilesAdded.ToString & " files]</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                        If threadBackup.CancellationPending AndAlso CancelBackup AndAlso MessageBox.Show("Do you want to cancel the current backup?", "Drarevex Backup", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                            CancelBackup = False
+                            SWLog.Write("<h4>Cancelled! [Backed up " & FilesAdded.ToString & " files]</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                            SWLog.Write("<p id = small>")
+                            SWLog.Write(SaveTo)
+                            SWLog.Close()
+                            ZOutStream.Finish()
+                            ZOutStream.Close()
+                            FilePercent = 0
+                            e.Cancel = True
+                            Exit Sub
+                        Else
+                            CancelBackup = False
+                        End If
+
+                        CurrentFile = Path.GetFileName(SourceFile)
+                        Me.threadWatch.ReportProgress(1)
+
+                        Using FStream As FileStream = IO.File.OpenRead(SourceFile)
+                            Dim CBuffer(2048) As Byte
+                            Dim BytesRead As Integer
+
+                            BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
+                            Dim CEntry As ZipEntry = New ZipEntry("Drive_" & Path.GetPathRoot(SourceFile).Substring(0, 1) & SourceFile.Substring(Path.GetPathRoot(SourceFile).TrimEnd("\"c).Length))
+                            CEntry.DateTime = Date.Now
+                            ZOutStream.PutNextEntry(CEntry)
+
+                            While BytesRead > 0
+                                ZOutStream.Write(CBuffer, 0, BytesRead)
+
+                                FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
+                                Me.threadWatch.ReportProgress(1)
+
+                                BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
+                            End While
+
+                            FStream.Close()
+                        End Using
+
+                        'progress
+                        FilesAdded += 1
+                        TotalProgress = FilesAdded * 100 \ BackupFiles.Count
+
+                        SWLog.Write(SourceFile & "<br>")
+
+                    Next
+
+                    SWLog.Write("<h4>Done!</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
                     SWLog.Write("<p id = small>")
                     SWLog.Write(SaveTo)
                     SWLog.Close()
-                    ZOutStream.Finish()
-                    ZOutStream.Close()
-                    FilePercent = 0
-                    e.Cancel = True
-                    Exit Sub
-                Else
-                    CancelBackup = False
-                End If
+                End Using
 
-                CurrentFile = Path.GetFileName(SourceFile)
-                Me.threadWatch.ReportProgress(1)
-
-                Dim FStream As FileStream = IO.File.OpenRead(SourceFile)
-                Dim CBuffer(2048) As Byte
-                Dim BytesRead As Integer
-
-                BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
-                Dim CEntry As ZipEntry = New ZipEntry(SourceFile.Replace("C:", "Drive_C"))
-                CEntry.DateTime = Date.Now
-                ZOutStream.PutNextEntry(CEntry)
-
-                While BytesRead > 0
-                    ZOutStream.Write(CBuffer, 0, BytesRead)
-
-                    FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
-                    Me.threadWatch.ReportProgress(1)
-
-                    BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
-                End While
-
-                FStream.Close()
-
-                'progress
-                FilesAdded += 1
-                TotalProgress = FilesAdded * 100 \ BackupFiles.Count
-
-                SWLog.Write(SourceFile & "<br>")
-
-            Next
-
-            SWLog.Write("<h4>Done!</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-            SWLog.Write("<p id = small>")
-            SWLog.Write(SaveTo)
-            SWLog.Close()
-
-            ZOutStream.Finish()
-            ZOutStream.Close()
+                ZOutStream.Finish()
+                ZOutStream.Close()
+            End Using
             Me.threadWatch.ReportProgress(1)
 
         ElseIf Mode = "Zip compression - tight" Then
 
             'FileOutput
             Dim SaveTo As String = Destination & "\" & CurrentTask & ".zip"
-            Dim ZOutStream As ZipOutputStream = New ZipOutputStream(File.Create(SaveTo))
+            Using ZOutStream As ZipOutputStream = New ZipOutputStream(File.Create(SaveTo))
 
-            'Compress
-            Dim FilesAdded As Integer = 0
+                'Compress
+                Dim FilesAdded As Integer = 0
 
-            ZOutStream.SetLevel(9)
+                ZOutStream.SetLevel(9)
 
-            If chkPassword.Checked Then
-                ZOutStream.Password = txtPassword.Text
-            End If
+                If PasswordProtect Then
+                    ZOutStream.Password = Password
+                End If
 
-            If chkSaveLog.Checked AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
-            Dim SWLog As StreamWriter = If(chkSaveLog.Checked, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
-            SWLog.Write("<h2>" & CurrentTask & "</h2>")
-            SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-            SWLog.Write(BackupFiles.Count.ToString & " item(s)")
-            SWLog.Write("<h4>Added</h4>")
-            SWLog.Write("<p id = small>")
+                If SaveLog AndAlso File.Exists(LogFile) = False Then : CreateLogFile() : End If
+                Using SWLog As StreamWriter = If(SaveLog, New StreamWriter(LogFile, True), New StreamWriter(Stream.Null))
+                    SWLog.Write("<h2>" & CurrentTask & "</h2>")
+                    SWLog.Write("<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                    SWLog.Write(BackupFiles.Count.ToString & " item(s)")
+                    SWLog.Write("<h4>Added</h4>")
+                    SWLog.Write("<p id = small>")
 
-            For Each SourceFile As String In BackupFiles
+                    For Each SourceFile As String In BackupFiles
 
-                If threadBackup.CancellationPending AndAlso CancelBackup AndAlso MessageBox.Show("Do you want to cancel the current backup?", "Drarevex Backup", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                    CancelBackup = False
-                    SWLog.Write("<h4>Cancelled! [Backed up " & FilesAdded.ToString & " files]</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                        If threadBackup.CancellationPending AndAlso CancelBackup AndAlso MessageBox.Show("Do you want to cancel the current backup?", "Drarevex Backup", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                            CancelBackup = False
+                            SWLog.Write("<h4>Cancelled! [Backed up " & FilesAdded.ToString & " files]</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
+                            SWLog.Write("<p id = small>")
+                            SWLog.Write(SaveTo)
+                            SWLog.Close()
+                            ZOutStream.Finish()
+                            ZOutStream.Close()
+                            FilePercent = 0
+                            e.Cancel = True
+                            Exit Sub
+                        Else
+                            CancelBackup = False
+                        End If
+
+                        CurrentFile = Path.GetFileName(SourceFile)
+                        Me.threadWatch.ReportProgress(1)
+
+                        Using FStream As FileStream = IO.File.OpenRead(SourceFile)
+                            Dim CBuffer(2048) As Byte
+                            Dim BytesRead As Integer
+
+                            BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
+                            Dim CEntry As ZipEntry = New ZipEntry("Drive_" & Path.GetPathRoot(SourceFile).Substring(0, 1) & SourceFile.Substring(Path.GetPathRoot(SourceFile).TrimEnd("\"c).Length))
+                            CEntry.DateTime = Date.Now
+                            ZOutStream.PutNextEntry(CEntry)
+
+                            While BytesRead > 0
+                                ZOutStream.Write(CBuffer, 0, BytesRead)
+
+                                FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
+                                Me.threadWatch.ReportProgress(1)
+
+                                BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
+                            End While
+
+                            FStream.Close()
+                        End Using
+
+                        'progress
+                        FilesAdded += 1
+                        TotalProgress = FilesAdded * 100 \ BackupFiles.Count
+
+                        SWLog.Write(SourceFile & "<br>")
+
+                    Next
+
+                    SWLog.Write("<h4>Done!</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
                     SWLog.Write("<p id = small>")
                     SWLog.Write(SaveTo)
                     SWLog.Close()
-                    ZOutStream.Finish()
-                    ZOutStream.Close()
-                    FilePercent = 0
-                    e.Cancel = True
-                    Exit Sub
-                Else
-                    CancelBackup = False
-                End If
+                End Using
 
-                CurrentFile = Path.GetFileName(SourceFile)
-                Me.threadWatch.ReportProgress(1)
-
-                Dim FStream As FileStream = IO.File.OpenRead(SourceFile)
-                Dim CBuffer(2048) As Byte
-                Dim BytesRead As Integer
-
-                BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
-                Dim CEntry As ZipEntry = New ZipEntry(SourceFile.Replace("C:", "Drive_C"))
-                CEntry.DateTime = Date.Now
-                ZOutStream.PutNextEntry(CEntry)
-
-                While BytesRead > 0
-                    ZOutStream.Write(CBuffer, 0, BytesRead)
-
-                    FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
-                    Me.threadWatch.ReportProgress(1)
-
-                    BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
-                End While
-
-                FStream.Close()
-
-                'progress
-                FilesAdded += 1
-                TotalProgress = FilesAdded * 100 \ BackupFiles.Count
-
-                SWLog.Write(SourceFile & "<br>")
-
-            Next
-
-            SWLog.Write("<h4>Done!</h4>" & "<p>" & Date.Now.ToLongDateString & ", " & Date.Now.ToLongTimeString & "<br>")
-            SWLog.Write("<p id = small>")
-            SWLog.Write(SaveTo)
-            SWLog.Close()
-
-            ZOutStream.Finish()
-            ZOutStream.Close()
+                ZOutStream.Finish()
+                ZOutStream.Close()
+            End Using
             Me.threadWatch.ReportProgress(1)
 
         End If

@@ -73,10 +73,9 @@ Public Class BackupTests
         frm.chkPassword.Checked = True
         frm.txtPassword.Text = "secret"
         frm.chkSaveLog.Checked = False
-        Assert.Equal("secret", Setting("drarevexbackup/settings/password"))
+        Assert.DoesNotContain("secret", File.ReadAllText(SettingsFile()))
         Assert.Equal("True", Setting("drarevexbackup/settings/protected"))
-        frm.tabGUI.SelectedTab = frm.Tasks
-        Application.DoEvents()
+        frm = Restart(frm)
 
         BackupNow(frm)
         Using zip As New ZipFile(Path.Combine(store, "Docs.zip"))
@@ -163,11 +162,12 @@ Public Class BackupTests
         For i = 1 To 24
             File.WriteAllText(Path.Combine(big, i & ".txt"), New String(Enumerable.Range(0, 1000000).Select(Function(n) "abcd"(random.Next(4))).ToArray()))
         Next
-        If Date.Now.Second > 55 Then Threading.Thread.Sleep(6000)
+        If Date.Now.Second > 50 Then Threading.Thread.Sleep(11000)
         Dim due As String = Date.Now.AddMinutes(1).ToShortTimeString()
         Dim store = NewFolder("store")
         Dim daily = TaskXml("Daily", 1, "*.txt", src(0)).Replace("<type>Manual</type>", "<type>Scheduled</type>").Replace("<next>12:00 PM</next>", "<next>" & due & "</next>").Replace("<days>*</days>", "<days>0;1;2;3;4;5;6;</days>")
-        Dim hourly = daily.Replace("Daily", "Hourly").Replace("*.txt", "*.doc").Replace("<every>day(s)</every>", "<every>hour(s)</every>").Replace("<interval>1</interval>", "<interval>2</interval>")
+        ' Hourly comes due at the next pass, when nothing runs, so the watcher starts it
+        Dim hourly = daily.Replace("Daily", "Hourly").Replace("*.txt", "*.doc").Replace("<every>day(s)</every>", "<every>hour(s)</every>").Replace("<interval>1</interval>", "<interval>2</interval>").Replace(due, Date.Now.AddMinutes(2).ToShortTimeString())
         File.WriteAllText(SettingsFile(), SettingsXml("Big", store, "Zip compression - tight", TaskXml("Big", 1, "*.*", big), daily, hourly))
         frm = Restart(frm)
         ' Backup Now! eight seconds before the watcher's pass ends, so the pass comes while it runs; the
@@ -177,7 +177,11 @@ Public Class BackupTests
         WaitFor(Function() False, 6)
         Threading.Thread.Sleep(4000)
 
-        Assert.True(RunUntil(frm, Function() File.Exists(Path.Combine(store, "Hourly.zip")) AndAlso Not frm.threadBackup.IsBusy, 150))
+        ' As under a debugger: a control touched from another thread than its form's throws
+        Control.CheckForIllegalCrossThreadCalls = True
+        Dim done As Boolean = RunUntil(frm, Function() File.Exists(Path.Combine(store, "Hourly.zip")) AndAlso Not frm.threadBackup.IsBusy, 210)
+        Control.CheckForIllegalCrossThreadCalls = False
+        Assert.True(done)
         Using zip As New ZipFile(Path.Combine(store, "Big.zip"))
             Assert.True(zip.TestArchive(True))
             Assert.Equal(24, zip.Count)

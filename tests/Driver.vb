@@ -125,6 +125,14 @@ Friend Module Driver
         Return frm.Tasks.Controls.Cast(Of Control).First(Function(c) c.Name.StartsWith("pnl")).Name
     End Function
 
+    ' The scheduled tasks the watcher holds, each with the time it pairs with it: "A=3:30 PM,B=4:00 PM"
+    Friend Function Schedule(ByVal frm As Drarevex.frmMainGUI) As String
+        Dim tasks, times As Collections.ArrayList
+        tasks = CType(GetType(Drarevex.frmMainGUI).GetField("ScheduledTasks", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), Collections.ArrayList)
+        times = CType(GetType(Drarevex.frmMainGUI).GetField("ScheduledTimes", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), Collections.ArrayList)
+        Return String.Join(",", Enumerable.Range(0, tasks.Count).Select(Function(i) tasks(i) & "=" & times(i)))
+    End Function
+
     ' The names of the tasks in the bar
     Friend Function Bar(ByVal frm As Drarevex.frmMainGUI) As String
         Return String.Join(",", frm.barTasks.Items.Select(Function(item) item.Text))

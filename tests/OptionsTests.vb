@@ -66,6 +66,7 @@ Public Class OptionsTests
         Assert.False(frm.btnRemoveLicense.Visible)
         Dim click As MethodInfo = GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
         click.Invoke(frm.lnkWebAddress, {New LinkLabelLinkClickedEventArgs(frm.lnkWebAddress.Links(0))})
+        Opened(1)
         click.Invoke(frm.lnkEmail, {New LinkLabelLinkClickedEventArgs(frm.lnkEmail.Links(0))})
         Assert.Equal({"http://www.backupvendor.example", "mailto:support@backupvendor.example?subject=BackItUP! Support"}, Opened(2))
 

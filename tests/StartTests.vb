@@ -17,7 +17,7 @@ Public Class StartTests
     <Fact>
     Public Sub SavedTasksAreListedAndTheLastSelected()
         Dim store = Path.Combine(Path.GetTempPath(), "elsewhere")
-        Dim frm = Start(SettingsXml("Mail", store, "Zip compression - fast", TaskXml("Docs", 1, "*.*", "/a"), TaskXml("Mail", 4, "*.*", "/b")))
+        Dim frm = Start(SettingsXml("Mail", store, "Zip compression - fast", TaskXml("Docs", 1, "*.*", "/a"), TaskXml("Mail", 4, "*.*", "/b")).Replace("<password />", "<password>plain-old</password>"))
         Assert.Equal("Docs,Mail", Bar(frm))
         Assert.Equal({1, 4}, frm.barTasks.Items.Select(Function(item) item.IconIndex).ToArray())
         Assert.Equal("Mail", frm.barTasks.SelectedItem.Text)
@@ -25,6 +25,22 @@ Public Class StartTests
         Assert.True(frm.btnEdit.Visible AndAlso frm.btnRemove.Visible AndAlso frm.btnBackup.Visible)
         Assert.Equal(store, frm.txtStore.Text)
         Assert.Equal("Zip compression - fast", frm.cboMethod.Text)
+        Assert.Equal("plain-old", frm.txtPassword.Text)
+        Assert.DoesNotContain("plain-old", File.ReadAllText(SettingsFile()))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UnreadableSettingsAreKeptAndSaid()
+        Dim xml = SettingsXml("*", "/s", "File copying", TaskXml("A", 0, "*.*", "/a").Replace("Manual", "Scheduled")).Replace("<log>True</log>", "<log>maybe</log>")
+        Dim frm As Drarevex.frmMainGUI = Nothing
+        Dim said = Answering(Sub() frm = Start(xml), DialogResult.OK)
+        Assert.Contains("settings.xml.bak", Assert.Single(said))
+        Assert.Contains("<task name=""A"">", File.ReadAllText(SettingsFile() & ".bak"))
+        Assert.Contains("<log>maybe</log>", File.ReadAllText(SettingsFile() & ".bak"))
+        Assert.Equal("", Bar(frm))
+        Assert.Equal("", Schedule(frm))
+        Assert.Equal("True", Setting("drarevexbackup/settings/log"))
         frm.Close()
     End Sub
 

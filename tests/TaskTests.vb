@@ -183,6 +183,64 @@ Public Class TaskTests
     End Sub
 
     <Fact>
+    Public Sub NamesWithQuotesAreListedEditedBackedUpAndRemoved()
+        Dim frm = Start()
+        Dim docs = NewFolder("docs"), store = NewFolder("store")
+        File.WriteAllText(Path.Combine(docs, "a.txt"), "alpha")
+        File.WriteAllText(SettingsFile(), SettingsXml("Mum's files", store, "File copying", TaskXml("Mum's files", 2, "*.*", docs), TaskXml("Docs", 1, "*.*", docs)))
+        frm = Restart(frm)
+        Assert.Equal("Mum's files,Docs", Bar(frm))
+        Assert.Equal("Mum's files", frm.barTasks.SelectedItem.Text)
+
+        frm.btnEdit.PerformClick()
+        frm.txtEditName.Text = "Mum's ""best"""
+        frm.btnNext.PerformClick()
+        Assert.Equal(docs, frm.txtSource.Text)
+        frm.btnNext.PerformClick()
+        frm.btnNext.PerformClick()
+        frm.btnNext.PerformClick()
+        Assert.Equal("pnlMain", Pane(frm))
+        Assert.Equal("2", Setting("drarevexbackup/tasks/task[@name=concat('Mum', ""'"", 's ""best""')]/img"))
+
+        frm.btnBackup.PerformClick()
+        Assert.True(WaitFor(Function() Not frm.threadBackup.IsBusy))
+        Assert.Equal("alpha", File.ReadAllText(store & "/Drive_" & docs & "/a.txt"))
+
+        Answering(AddressOf frm.btnRemove.PerformClick, DialogResult.Yes)
+        Assert.Equal("Docs", Bar(frm))
+        Assert.Equal("Docs", Setting("drarevexbackup/tasks/task/@name"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EditChecksSourcesAndKeepsTheOtherScheduledTimes()
+        Dim frm = Start()
+        Dim docs = NewFolder("docs")
+        Dim at = Function(Name As String, Time As String) TaskXml(Name, 1, "*.*", docs).Replace("Manual", "Scheduled").Replace("12:00 PM", Time)
+        File.WriteAllText(SettingsFile(), SettingsXml("C", "/s", "File copying", at("A", "3:30 PM"), at("B", "4:00 PM"), at("C", "3:30 PM")))
+        frm = Restart(frm)
+        Assert.Equal("A=3:30 PM,B=4:00 PM,C=3:30 PM", Schedule(frm))
+
+        frm.btnEdit.PerformClick()
+        frm.btnNext.PerformClick()
+        frm.btnRemoveSource.PerformClick()
+        Assert.Equal({"There are no sources added."}, Answering(AddressOf frm.btnNext.PerformClick, DialogResult.OK))
+        AddFolder(frm, docs)
+        frm.cboMasks.Text = "-*.tmp,*.doc"
+        Assert.Equal({"You can not combine an exclude mask (-*.*) with an include mask (*.*).  Check your mask settings."}, Answering(AddressOf frm.btnNext.PerformClick, DialogResult.OK))
+        Assert.Equal("pnlTaskStep2", Pane(frm))
+        frm.cboMasks.Text = "*.*"
+        frm.btnNext.PerformClick()
+        frm.btnNext.PerformClick()
+        frm.btnNext.PerformClick()
+        Assert.Equal("A=3:30 PM,B=4:00 PM,C=3:30 PM", Schedule(frm))
+
+        Answering(AddressOf frm.btnRemove.PerformClick, DialogResult.Yes)
+        Assert.Equal("A=3:30 PM,B=4:00 PM", Schedule(frm))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub RemoveSelectsNeighbourThenNone()
         Dim frm = Start(SettingsXml("B", "/s", "File copying", TaskXml("A", 0, "*.*", "/a"), TaskXml("B", 1, "*.*", "/b"), TaskXml("C", 2, "*.*", "/c")))
         Answering(AddressOf frm.btnRemove.PerformClick, DialogResult.No)
