@@ -91,6 +91,7 @@ Partial Class frmMainGUI
     Friend WithEvents pnlTaskStep4 As System.Windows.Forms.Panel
     Friend WithEvents lblAttach As System.Windows.Forms.Label
     Friend WithEvents lvIcons As System.Windows.Forms.ListView
+    Private WithEvents imgList As System.Windows.Forms.ImageList
     Friend WithEvents txtEditName As System.Windows.Forms.TextBox
     Friend WithEvents picIcon As System.Windows.Forms.PictureBox
     Friend WithEvents threadWatch As System.ComponentModel.BackgroundWorker
