@@ -6,7 +6,7 @@ Imports System.Xml
 Partial Public Class frmMainGUI
     Inherits System.Windows.Forms.Form
 
-#Region "Schedule Tasks"
+#Region "Add Task"
 
     '- NEW TASK CREATION ----------------------------------------------------------------
     '-----------------------------------------------------------------------------------
@@ -306,11 +306,11 @@ Partial Public Class frmMainGUI
     '   the label on the control panel view.
     '-----------------------------------------------------------------------------------
     '-----------------------------------------------------------------------------------
-    Private Sub barTasks_SelectionChanged(ByVal sender As Object, ByVal ButtonText As Drarevex.Listbar.Control.Listbar.SelectionChangedEventArgs) Handles barTasks.SelectionChanged
+    Private Sub barTasks_SelectionChanged(ByVal sender As Object, ByVal e As Drarevex.Listbar.Control.Listbar.SelectionChangedEventArgs) Handles barTasks.SelectionChanged
         ' Every selection change writes and saves the file, so the last selected task is kept on
         ' disk.
-        XMLFile.SelectSingleNode("drarevexbackup/settings/last/text()").Value = ButtonText.Item.Text
-        lblTask.Text = " " & ButtonText.Item.Text
+        XMLFile.SelectSingleNode("drarevexbackup/settings/last/text()").Value = e.Item.Text
+        lblTask.Text = " " & e.Item.Text
         XMLFile.Save(XMLFileName)
     End Sub
 
