@@ -222,21 +222,16 @@ Partial Public Class frmMainGUI
                                         Password = txtPassword.Text
                                     End Sub))
         Dim Mask As String = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(CurrentTask) & "]/mask/text()").Value
-        Dim NewMask As String
         Dim xmlTask As System.Xml.XmlElement
         Dim xmlSource As System.Xml.XmlNodeList
         Dim maskTo As Integer
         Dim maskFrom As Integer
         Dim Files As New ArrayList
         Dim drive As String
-        Dim arrMask() As String
         Dim maskItem As String
-        Dim arrExclusions() As String
         Dim exclusion As String
-        Dim ExclusionList As ArrayList
-        Dim RemoveExclusion As String
 
-        xmlTask = CType(Me.XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(CurrentTask) & "]"), System.Xml.XmlElement)
+        xmlTask = XMLFile.SelectSingleNode("drarevexbackup/tasks/task[@name=" & XPathText(CurrentTask) & "]")
         xmlSource = xmlTask.GetElementsByTagName("source")
 
         'Scan the array of source(s) and if the source is a directory, get the files and put them into an array
@@ -253,8 +248,7 @@ Partial Public Class frmMainGUI
                     ' later sources reuse the stripped form.
                     maskFrom = Mask.IndexOf("(") + 1
                     maskTo = Mask.IndexOf(")")
-                    NewMask = Mask.Substring(maskFrom, maskTo - maskFrom)
-                    Mask = NewMask.Replace(" ", "")
+                    Mask = Mask.Substring(maskFrom, maskTo - maskFrom).Replace(" ", "")
                 End If
 
                 ' A mask with "-*" lists exclusions. Every file is collected, then each item such
@@ -263,23 +257,18 @@ Partial Public Class frmMainGUI
 
                     Files.AddRange(Directory.GetFiles(xmlSource.Item(I).InnerText, "*.*", SearchOption.AllDirectories))
 
-                    arrExclusions = Mask.Split(",".ToCharArray)
-                    For Each exclusion In arrExclusions
+                    For Each exclusion In Mask.Split(",".ToCharArray)
                         ' An empty item ends the list. A trailing comma is harmless, but items
                         ' after an empty one, as in "*.a,,*.b", are ignored.
                         If exclusion.Length = 0 Then : Exit For : End If
-                        RemoveExclusion = exclusion.Replace("-*", "*")
-
-                        ExclusionList = New ArrayList(Directory.GetFiles(xmlSource.Item(I).InnerText, RemoveExclusion, SearchOption.AllDirectories))
-                        For Each removeFile As String In ExclusionList
+                        For Each removeFile As String In Directory.GetFiles(xmlSource.Item(I).InnerText, exclusion.Replace("-*", "*"), SearchOption.AllDirectories)
                             Files.Remove(removeFile)
                         Next removeFile
                     Next exclusion
 
                 Else
 
-                    arrMask = Mask.Split(",".ToCharArray)
-                    For Each maskItem In arrMask
+                    For Each maskItem In Mask.Split(",".ToCharArray)
                         If maskItem.Length = 0 Then : Exit For : End If
                         Files.AddRange(Directory.GetFiles(xmlSource.Item(I).InnerText, maskItem, SearchOption.AllDirectories))
                     Next maskItem

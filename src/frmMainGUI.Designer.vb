@@ -120,8 +120,8 @@ Partial Class frmMainGUI
     Dim TaskMode As String
     Dim NewTaskStep As Integer
     Dim XMLFile As New System.Xml.XmlDocument
-    Dim XMLFileName As New String(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Belverix Backup\settings.xml")
-    Dim LogFile As New String(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Belverix Backup\log.html")
+    Dim XMLFileName As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Belverix Backup\settings.xml"
+    Dim LogFile As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Belverix Backup\log.html"
     Dim chkDay() As System.Windows.Forms.CheckBox
     Dim Working As Boolean
     Dim CurrentTask As String

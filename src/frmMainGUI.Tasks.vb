@@ -107,8 +107,7 @@ Partial Public Class frmMainGUI
         End If
 
         ' add new task button item
-        Dim NewButton As Listbar.Control.Listbar.ButtonListbarItem = New Listbar.Control.Listbar.ButtonListbarItem(lblTaskName.Text.Substring(1), lvIcons.SelectedItems(0).Index)
-        barTasks.Items.Add(NewButton)
+        barTasks.Items.Add(New Listbar.Control.Listbar.ButtonListbarItem(lblTaskName.Text.Substring(1), lvIcons.SelectedItems(0).Index))
         barTasks.Items(barTasks.Items.Count - 1).Selected = True
 
         ' turn the listbar back on
