@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports ICSharpCode.SharpZipLib.Zip
 
-' J7 to J9: Backup Now! in each mode, incremental runs, masks, cancelling and the scheduled run.
+' Backup Now! in each mode, incremental runs, masks, cancelling and the scheduled run.
 Public Class BackupTests
 
     ' A source tree: src/a.txt, src/sub/b.doc, src/c.tmp, more/d.txt and the single file e.txt

@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-' J10 to J12, J14 and J15: options, the activity log, About and the licence, the tray and Help.
+' Options, the activity log, About and the licence, the tray and Help.
 Public Class OptionsTests
 
     ' What the shell was asked to open, in order

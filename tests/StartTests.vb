@@ -1,4 +1,4 @@
-' J1: the program starts, creates or loads settings.xml and lists the saved tasks.
+' The program starts, creates or loads settings.xml and lists the saved tasks.
 Public Class StartTests
 
     <Fact>

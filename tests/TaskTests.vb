@@ -1,4 +1,4 @@
-' J2 to J6 and J13: the task wizard, editing, removing and selecting tasks, and the trial limit.
+' The task wizard, editing, removing and selecting tasks, and the trial limit.
 Public Class TaskTests
 
     Private Shared Sub AddFolder(ByVal frm As Drarevex.frmMainGUI, ByVal Folder As String)
