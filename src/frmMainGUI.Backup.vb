@@ -453,8 +453,11 @@ Partial Public Class frmMainGUI
                                 ZOutStream.Write(CBuffer, 0, BytesRead)
                                 ' An empty file never enters this loop because its first read returns 0, so
                                 ' Length is never 0 here. Example: 1024 of 4096 bytes gives 25.
-                                FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
-                                Me.threadWatch.ReportProgress(1)
+                                ' Reported only when the percent moves: a report per chunk floods the form's thread, which then takes no clicks.
+                                If FilePercent <> FStream.Position * 100 \ FStream.Length Then
+                                    FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
+                                    Me.threadWatch.ReportProgress(1)
+                                End If
 
                                 BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
 
@@ -538,8 +541,10 @@ Partial Public Class frmMainGUI
                             While BytesRead > 0
                                 ZOutStream.Write(CBuffer, 0, BytesRead)
 
-                                FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
-                                Me.threadWatch.ReportProgress(1)
+                                If FilePercent <> FStream.Position * 100 \ FStream.Length Then
+                                    FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
+                                    Me.threadWatch.ReportProgress(1)
+                                End If
 
                                 BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
                             End While
@@ -621,8 +626,10 @@ Partial Public Class frmMainGUI
                             While BytesRead > 0
                                 ZOutStream.Write(CBuffer, 0, BytesRead)
 
-                                FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
-                                Me.threadWatch.ReportProgress(1)
+                                If FilePercent <> FStream.Position * 100 \ FStream.Length Then
+                                    FilePercent = CInt(FStream.Position * 100 \ FStream.Length)
+                                    Me.threadWatch.ReportProgress(1)
+                                End If
 
                                 BytesRead = FStream.Read(CBuffer, 0, CBuffer.Length)
                             End While

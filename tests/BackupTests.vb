@@ -150,6 +150,16 @@ Public Class BackupTests
         Assert.Equal(1, said.Count)
         Assert.Contains("Cancelled!", LastRun())
         Assert.False(Directory.Exists(store) AndAlso Directory.GetFiles(store, "*.bin", SearchOption.AllDirectories).Length = 6)
+
+        ' A zip run reports a file's progress once a percent, not once a 2 KB chunk: a flood of reports
+        ' keeps the form's thread from taking the click on the cancel picture
+        File.WriteAllText(SettingsFile(), SettingsXml("Big", NewFolder("store"), "Zip compression - tight", TaskXml("Big", 1, "1.bin", src)))
+        frm = Restart(frm)
+        Dim reports As Integer = 0
+        AddHandler frm.threadWatch.ProgressChanged, Sub() reports += 1
+        BackupNow(frm)
+        Assert.Contains("<h4>Done!</h4>", LastRun())
+        Assert.InRange(reports, 1, 200)
         frm.Close()
     End Sub
 
