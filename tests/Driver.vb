@@ -45,6 +45,10 @@ Friend Module Driver
         End If
         ' Each form's watcher keeps a pool thread asleep; enough threads start the next one at once
         Threading.ThreadPool.SetMinThreads(100, 100)
+        ' The last test's messages are handled before the new form exists: a bar button that it removed
+        ' can still be painted after its form's image list is gone, and Mono answers the exception by
+        ' closing every open form
+        Application.DoEvents()
         Dim frm As New Drarevex.frmMainGUI()
         frm.Show()
         Application.DoEvents()
